@@ -117,9 +117,10 @@ Public Class MainForm
             With ResultGrid
                 ' Row 0 of the array holds the 1-based start byte of each column and row 1 holds
                 ' its byte width. Both are copied out once so the grid is not read for every line.
-                ReDim Preserve sglRowSCol(1, .RowCount - 1)
+                ' The last row is the blank new-row line and is left out.
+                ReDim Preserve sglRowSCol(1, .RowCount - 2)
 
-                For lintLoop As Integer = 0 To .RowCount - 1
+                For lintLoop As Integer = 0 To .RowCount - 2
                     sglRowSCol(0, lintLoop) = .Item(0, lintLoop).Value
                     sglRowSCol(1, lintLoop) = .Item(1, lintLoop).Value
                 Next
@@ -138,6 +139,15 @@ Public Class MainForm
             lintNum_SplitCnt = 0
 
             While swReader.EndOfStream = False
+                strLine = swReader.ReadLine
+
+                ' With the output condition on, a line is written only when its text from the
+                ' condition column (a 1-based Shift_JIS byte) on begins with the search string. A
+                ' line left out is not counted and opens no split file.
+                If ConditionCheck.Checked = True AndAlso SliceByBytes(strLine, ConditionBox.Value).StartsWith(ConditionText.Text, StringComparison.Ordinal) = False Then
+                    Continue While
+                End If
+
                 ' A split file is opened only when a line is about to be written. With a split of
                 ' 1000 and 2500 input lines this gives _0 and _1 with 1000 lines each and _2 with
                 ' 500, and no empty trailing file.
@@ -146,7 +156,6 @@ Public Class MainForm
                     blnRowSplitFlg = False
                 End If
 
-                strLine = swReader.ReadLine
                 sbdLine = New System.Text.StringBuilder
 
                 For lintLoop As Integer = 0 To UBound(sglRowSCol, 2)
@@ -279,6 +288,10 @@ Public Class MainForm
         Return strReturn
 
     End Function
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        mbolCancel = True
+    End Sub
 
     Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
         Me.Close()
