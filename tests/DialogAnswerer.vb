@@ -51,11 +51,14 @@ Friend Class DialogAnswerer
     End Sub
 
     Private Shared Function FieldOf(ByVal objTarget As Object, ByVal strName As String) As Object
+        ' A private field is found only on the type that declares it, so the base types are searched.
         Dim typTarget As Type = objTarget.GetType
-        Do Until typTarget.GetField(strName, BindingFlags.Instance Or BindingFlags.NonPublic) IsNot Nothing
+        Dim fldTarget As FieldInfo = typTarget.GetField(strName, BindingFlags.Instance Or BindingFlags.NonPublic)
+        Do While fldTarget Is Nothing
             typTarget = typTarget.BaseType
+            fldTarget = typTarget.GetField(strName, BindingFlags.Instance Or BindingFlags.NonPublic)
         Loop
-        Return typTarget.GetField(strName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(objTarget)
+        Return fldTarget.GetValue(objTarget)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
