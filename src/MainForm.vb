@@ -72,7 +72,7 @@ Public Class MainForm
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
@@ -94,9 +94,12 @@ Public Class MainForm
 
         Me.Cursor = Cursors.WaitCursor
 
-        Dim blnRowSplitFlg As Boolean
+        ' True while no split file is open, so nothing is closed after the loop when no line
+        ' was written.
+        Dim blnRowSplitFlg As Boolean = True
+        Dim objWrite As System.IO.StreamWriter = Nothing
+        Dim swReader As System.IO.StreamReader = Nothing
         Try
-            Dim objWrite As System.IO.StreamWriter = Nothing
             Dim sbdLine As System.Text.StringBuilder
             Dim sglRowSCol(,) As Integer = New Integer(1, 0) {}
 
@@ -127,7 +130,7 @@ Public Class MainForm
 
             End With
 
-            Dim swReader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(Trim(LoadFileBox.Text), System.Text.Encoding.GetEncoding("Shift-Jis"))
+            swReader = My.Computer.FileSystem.OpenTextFileReader(Trim(LoadFileBox.Text), System.Text.Encoding.GetEncoding("Shift-Jis"))
             Dim strLine As String
 
             If RowSplitBox.Value = 0 Then
@@ -209,10 +212,13 @@ Public Class MainForm
             swReader.Dispose()
 
         Catch ex As Exception
-
+            ' The caller shows the error instead of 完了しました.
+            Throw
         Finally
-            ' Each control disabled at the start must be re-enabled here. Otherwise an exception
-            ' would leave the form locked.
+            ' Each control disabled at the start must be re-enabled here, and the files closed.
+            ' Otherwise an exception would leave the form and the files locked.
+            If objWrite IsNot Nothing Then objWrite.Close()
+            If swReader IsNot Nothing Then swReader.Close()
             Me.Cursor = Cursors.Default
             Me.LoadFileBox.Enabled = True
             Me.OpenButton.Enabled = True

@@ -110,10 +110,13 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub Export_SplitsEveryNLinesWithoutEmptyTrailingFile()
-        SetInput(Numbered(2500))
+        SetInput()
         Grid.Rows.Add("1", "0")
         Find(Of NumericUpDown)("nudRowSplit").Value = 1000
+        Assert.Equal("完了しました", ClickWithAnswers("btnStart").Last)
+        Assert.False(OutputExists("FixedWidthExport_0"))
 
+        SetInput(Numbered(2500))
         Assert.Equal("完了しました", ClickWithAnswers("btnStart").Last)
         Assert.Equal(Numbered(1000), Output("FixedWidthExport_0"))
         Assert.Equal(Numbered(2000).Skip(1000), Output("FixedWidthExport_1"))
@@ -123,7 +126,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Export_StopsOnMissingFileOrEmptyLayout()
+    Public Sub Export_StopsOnMissingFileEmptyLayoutOrWriteFailure()
         Find(Of TextBox)("txtLoadFile").Text = Path.Combine(mstrWork, "none.txt")
         Grid.Rows.Add("1", "0")
         Assert.Equal("ファイルがありません", ClickWithAnswers("btnStart").Last)
@@ -133,6 +136,19 @@ Public Class MainFormTests
         Grid.Rows.Clear()
         Assert.Equal("出力設定を行ってください", ClickWithAnswers("btnStart").Last)
         Assert.False(OutputExists("FixedWidthExport"))
+
+        ' A folder in the output file's place makes the write fail: an error, not 完了しました.
+        Grid.Rows.Add("1", "0")
+        Dim strBlocked As String = Path.Combine(Application.StartupPath, "FixedWidthExport.txt")
+        Directory.CreateDirectory(strBlocked)
+        Try
+            Dim lstMessages As List(Of String) = ClickWithAnswers("btnStart")
+            Assert.Equal(2, lstMessages.Count)
+            Assert.NotEqual("完了しました", lstMessages.Last)
+            Assert.True(Find(Of Button)("btnStart").Enabled)
+        Finally
+            Directory.Delete(strBlocked)
+        End Try
     End Sub
 
     <Fact>
