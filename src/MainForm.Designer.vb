@@ -31,7 +31,7 @@ Partial Class MainForm
         Me.MainStatusStrip = New System.Windows.Forms.StatusStrip()
         Me.ProgressBar = New System.Windows.Forms.ToolStripProgressBar()
         Me.CountLabel = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.ResultGrid = New System.Windows.Forms.DataGridView()
+        Me.LayoutGrid = New System.Windows.Forms.DataGridView()
         Me.StartColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.LengthColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.StartButton = New System.Windows.Forms.Button()
@@ -50,7 +50,7 @@ Partial Class MainForm
         Me.ConditionKeyLabel = New System.Windows.Forms.Label()
         Me.ConditionColumnLabel = New System.Windows.Forms.Label()
         Me.MainStatusStrip.SuspendLayout()
-        CType(Me.ResultGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.RowSplitBox, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ConditionBox, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ConditionPanel.SuspendLayout()
@@ -104,20 +104,20 @@ Partial Class MainForm
         Me.CountLabel.Name = "tssLCnt"
         Me.CountLabel.Size = New System.Drawing.Size(0, 17)
         '
-        'ResultGrid
+        'LayoutGrid
         '
-        Me.ResultGrid.AllowUserToResizeRows = False
-        Me.ResultGrid.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.LayoutGrid.AllowUserToResizeRows = False
+        Me.LayoutGrid.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ResultGrid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
-        Me.ResultGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.ResultGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.StartColumn, Me.LengthColumn})
-        Me.ResultGrid.Location = New System.Drawing.Point(12, 143)
-        Me.ResultGrid.Name = "dgvList"
-        Me.ResultGrid.RowTemplate.Height = 21
-        Me.ResultGrid.Size = New System.Drawing.Size(437, 205)
-        Me.ResultGrid.TabIndex = 4
+        Me.LayoutGrid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        Me.LayoutGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.LayoutGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.StartColumn, Me.LengthColumn})
+        Me.LayoutGrid.Location = New System.Drawing.Point(12, 143)
+        Me.LayoutGrid.Name = "dgvList"
+        Me.LayoutGrid.RowTemplate.Height = 21
+        Me.LayoutGrid.Size = New System.Drawing.Size(437, 205)
+        Me.LayoutGrid.TabIndex = 4
         '
         'StartColumn
         '
@@ -287,7 +287,7 @@ Partial Class MainForm
         Me.Controls.Add(Me.CancelButton)
         Me.Controls.Add(Me.EndButton)
         Me.Controls.Add(Me.StartButton)
-        Me.Controls.Add(Me.ResultGrid)
+        Me.Controls.Add(Me.LayoutGrid)
         Me.Controls.Add(Me.MainStatusStrip)
         Me.Controls.Add(Me.OpenButton)
         Me.Controls.Add(Me.LoadFileBox)
@@ -297,7 +297,7 @@ Partial Class MainForm
         Me.Text = "TextSelOut"
         Me.MainStatusStrip.ResumeLayout(False)
         Me.MainStatusStrip.PerformLayout()
-        CType(Me.ResultGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutGrid, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.RowSplitBox, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ConditionBox, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ConditionPanel.ResumeLayout(False)
@@ -312,7 +312,7 @@ Partial Class MainForm
     Friend WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents MainStatusStrip As System.Windows.Forms.StatusStrip
     Friend WithEvents CountLabel As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents ResultGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents LayoutGrid As System.Windows.Forms.DataGridView
     Friend WithEvents StartButton As System.Windows.Forms.Button
     Friend WithEvents EndButton As System.Windows.Forms.Button
     Friend WithEvents CancelButton As System.Windows.Forms.Button

@@ -51,7 +51,7 @@ Public Class MainForm
                 Exit Sub
             End If
 
-            With ResultGrid
+            With LayoutGrid
                 .EndEdit()
                 ' The grid keeps a blank new-row line at the end, so a RowCount of 1 means no
                 ' column layout has been entered.
@@ -82,7 +82,7 @@ Public Class MainForm
         Me.OpenButton.Enabled = False
         Me.StartButton.Enabled = False
         Me.EndButton.Enabled = False
-        Me.ResultGrid.Enabled = False
+        Me.LayoutGrid.Enabled = False
         Me.CancelButton.Visible = True
         Me.CountLabel.Text = String.Empty
         Me.ProgressBar.Visible = True
@@ -117,7 +117,7 @@ Public Class MainForm
                 End If
             End With
 
-            With ResultGrid
+            With LayoutGrid
                 ' Row 0 of the array holds the 1-based start byte of each column and row 1 holds
                 ' its byte width. Both are copied out once so the grid is not read for every line.
                 ' The last row is the blank new-row line and is left out.
@@ -223,7 +223,7 @@ Public Class MainForm
             Me.LoadFileBox.Enabled = True
             Me.OpenButton.Enabled = True
             Me.StartButton.Enabled = True
-            Me.ResultGrid.Enabled = True
+            Me.LayoutGrid.Enabled = True
             Me.EndButton.Enabled = True
             Me.CancelButton.Visible = False
             Me.ProgressBar.Visible = False
@@ -325,7 +325,7 @@ Public Class MainForm
         Dim strRead As String
         Dim strReadAry() As String
         Dim lngnum As Integer = 0
-        With ResultGrid
+        With LayoutGrid
             ' Loading replaces the whole layout rather than adding to it.
             .Rows.Clear()
 
@@ -371,7 +371,7 @@ Public Class MainForm
             End If
         End With
 
-        With ResultGrid
+        With LayoutGrid
             ' EndEdit commits a cell that is still being edited, so its value is included in what
             ' is saved.
             .EndEdit()
