@@ -98,10 +98,10 @@ Public Class MainForm
         ' was written.
         Dim blnRowSplitFlg As Boolean = True
         Dim objWrite As System.IO.StreamWriter = Nothing
-        Dim swReader As System.IO.StreamReader = Nothing
+        Dim objRead As System.IO.StreamReader = Nothing
         Try
             Dim sbdLine As System.Text.StringBuilder
-            Dim sglRowSCol(,) As Integer = New Integer(1, 0) {}
+            Dim lintRowSCol(,) As Integer = New Integer(1, 0) {}
 
             Dim lintNum As Integer
             Dim lintNum_Split As Integer
@@ -121,16 +121,16 @@ Public Class MainForm
                 ' Row 0 of the array holds the 1-based start byte of each column and row 1 holds
                 ' its byte width. Both are copied out once so the grid is not read for every line.
                 ' The last row is the blank new-row line and is left out.
-                ReDim Preserve sglRowSCol(1, .RowCount - 2)
+                ReDim Preserve lintRowSCol(1, .RowCount - 2)
 
                 For lintLoop As Integer = 0 To .RowCount - 2
-                    sglRowSCol(0, lintLoop) = .Item(0, lintLoop).Value
-                    sglRowSCol(1, lintLoop) = .Item(1, lintLoop).Value
+                    lintRowSCol(0, lintLoop) = .Item(0, lintLoop).Value
+                    lintRowSCol(1, lintLoop) = .Item(1, lintLoop).Value
                 Next
 
             End With
 
-            swReader = My.Computer.FileSystem.OpenTextFileReader(Trim(LoadFileBox.Text), System.Text.Encoding.GetEncoding("Shift-Jis"))
+            objRead = My.Computer.FileSystem.OpenTextFileReader(Trim(LoadFileBox.Text), System.Text.Encoding.GetEncoding("Shift-Jis"))
             Dim strLine As String
 
             If RowSplitBox.Value = 0 Then
@@ -141,8 +141,8 @@ Public Class MainForm
             lintNum_Split = 0
             lintNum_SplitCnt = 0
 
-            While swReader.EndOfStream = False
-                strLine = swReader.ReadLine
+            While objRead.EndOfStream = False
+                strLine = objRead.ReadLine
 
                 ' With the output condition on, a line is written only when its text from the
                 ' condition column (a 1-based Shift_JIS byte) on begins with the search string. A
@@ -161,14 +161,14 @@ Public Class MainForm
 
                 sbdLine = New System.Text.StringBuilder
 
-                For lintLoop As Integer = 0 To UBound(sglRowSCol, 2)
+                For lintLoop As Integer = 0 To UBound(lintRowSCol, 2)
                     ' Positions are counted in Shift_JIS bytes, the same encoding used to read the
                     ' file, so a double-byte character takes two positions.
-                    sbdLine.Append(SliceByBytes(strLine, sglRowSCol(0, lintLoop), sglRowSCol(1, lintLoop), "Shift_Jis"))
+                    sbdLine.Append(SliceByBytes(strLine, lintRowSCol(0, lintLoop), lintRowSCol(1, lintLoop), "Shift_Jis"))
 
                     ' The tab goes only between columns, so each output line has one fewer tab
                     ' than there are layout rows.
-                    If CsvCheck.Checked = True AndAlso lintLoop <> UBound(sglRowSCol, 2) Then
+                    If CsvCheck.Checked = True AndAlso lintLoop <> UBound(lintRowSCol, 2) Then
                         sbdLine.Append(vbTab)
                     End If
                 Next
@@ -208,8 +208,8 @@ Public Class MainForm
 
             End If
 
-            swReader.Close()
-            swReader.Dispose()
+            objRead.Close()
+            objRead.Dispose()
 
         Catch ex As Exception
             ' The caller shows the error instead of 完了しました.
@@ -218,7 +218,7 @@ Public Class MainForm
             ' Each control disabled at the start must be re-enabled here, and the files closed.
             ' Otherwise an exception would leave the form and the files locked.
             If objWrite IsNot Nothing Then objWrite.Close()
-            If swReader IsNot Nothing Then swReader.Close()
+            If objRead IsNot Nothing Then objRead.Close()
             Me.Cursor = Cursors.Default
             Me.LoadFileBox.Enabled = True
             Me.OpenButton.Enabled = True
@@ -324,7 +324,7 @@ Public Class MainForm
         Dim sr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.GetEncoding("Shift-Jis"))
         Dim strRead As String
         Dim strReadAry() As String
-        Dim lngnum As Integer = 0
+        Dim lintNum As Integer = 0
         With LayoutGrid
             ' Loading replaces the whole layout rather than adding to it.
             .Rows.Clear()
@@ -336,9 +336,9 @@ Public Class MainForm
                 ' further fields are ignored.
                 If UBound(strReadAry) >= 1 Then
                     .Rows.Add()
-                    .Item(0, lngnum).Value = strReadAry(0)
-                    .Item(1, lngnum).Value = strReadAry(1)
-                    lngnum = lngnum + 1
+                    .Item(0, lintNum).Value = strReadAry(0)
+                    .Item(1, lintNum).Value = strReadAry(1)
+                    lintNum = lintNum + 1
                 End If
 
             Loop
@@ -353,7 +353,7 @@ Public Class MainForm
     Private Sub btnSetSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetSaveButton.Click
         Dim strFile As String
         Dim sw As System.IO.StreamWriter = Nothing
-        Dim lngnum As Integer
+        Dim lintNum As Integer
         With SaveDialog
             .Filter = "TextSeOut設定ファイル|*.tso"
             If .ShowDialog = Windows.Forms.DialogResult.Cancel Then
@@ -378,8 +378,8 @@ Public Class MainForm
             sw = New System.IO.StreamWriter(strFile, True, System.Text.Encoding.GetEncoding("Shift-Jis"))
 
             ' The loop stops at RowCount - 2 to leave out the blank new-row line.
-            For lngnum = 0 To .RowCount - 2
-                sw.WriteLine(ToText(.Item(0, lngnum).Value) & vbTab & ToText(.Item(1, lngnum).Value))
+            For lintNum = 0 To .RowCount - 2
+                sw.WriteLine(ToText(.Item(0, lintNum).Value) & vbTab & ToText(.Item(1, lintNum).Value))
             Next
 
             sw.Close()
