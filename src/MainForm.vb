@@ -303,7 +303,7 @@ Public Class MainForm
         Me.Close()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.CancelButton.Visible = False
         Me.ProgressBar.Visible = False
         Me.CsvCheck.Checked = False
