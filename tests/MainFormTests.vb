@@ -6,7 +6,7 @@ Imports System.Text
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' MainForm の各ジョブを、利用者と同じくボタンから実行して確かめます。
+''' MainForm の各機能を、利用者と同じくボタンから実行して確かめます。
 ''' </summary>
 Public Class MainFormTests
     Implements IDisposable
