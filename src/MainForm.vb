@@ -94,9 +94,6 @@ Public Class MainForm
 
         Me.Cursor = Cursors.WaitCursor
 
-        ' True while no split file is open, so nothing is closed after the loop when no line
-        ' was written.
-        Dim blnRowSplitFlg As Boolean = True
         Dim objWrite As System.IO.StreamWriter = Nothing
         Dim objRead As System.IO.StreamReader = Nothing
         Try
@@ -156,7 +153,6 @@ Public Class MainForm
                 ' 500, and no empty trailing file.
                 If RowSplitBox.Value > 0 AndAlso lintNum_Split = 0 Then
                     objWrite = New System.IO.StreamWriter(Application.StartupPath & "\" & My.Application.Info.ProductName & "_" & lintNum_SplitCnt.ToString & ".txt", False, System.Text.Encoding.GetEncoding("Shift-Jis"))
-                    blnRowSplitFlg = False
                 End If
 
                 sbdLine = New System.Text.StringBuilder
@@ -178,14 +174,10 @@ Public Class MainForm
                 lintNum = lintNum + 1
                 lintNum_Split = lintNum_Split + 1
 
-                ' blnRowSplitFlg records that the current split file is already closed, so the
-                ' close after the loop is not repeated when the line count ends exactly on a split
-                ' boundary.
                 If RowSplitBox.Value > 0 AndAlso lintNum_Split = RowSplitBox.Value Then
                     lintNum_Split = 0
                     lintNum_SplitCnt = lintNum_SplitCnt + 1
                     objWrite.Close()
-                    blnRowSplitFlg = True
                 End If
                 CountLabel.Text = Format(lintNum, "#,##0") & "件出力..."
 
@@ -201,22 +193,10 @@ Public Class MainForm
 
             End While
 
-            If RowSplitBox.Value = 0 Then
-                objWrite.Close()
-            Else
-                If blnRowSplitFlg = False Then objWrite.Close()
-
-            End If
-
-            objRead.Close()
-            objRead.Dispose()
-
-        Catch ex As Exception
-            ' The caller shows the error instead of 完了しました.
-            Throw
         Finally
-            ' Each control disabled at the start must be re-enabled here, and the files closed.
-            ' Otherwise an exception would leave the form and the files locked.
+            ' Each control disabled at the start must be re-enabled here, and the files closed,
+            ' also after an error, which goes on to the caller to be shown. A split file already
+            ' closed at its boundary is closed again without effect.
             If objWrite IsNot Nothing Then objWrite.Close()
             If objRead IsNot Nothing Then objRead.Close()
             Me.Cursor = Cursors.Default
